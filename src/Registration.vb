@@ -288,6 +288,7 @@ Public Class clsRegistration
             xs = Nothing
             ostream = Nothing
             writer = Nothing
+            Return True
 
         Catch ex As Exception
             Throw ex
@@ -302,7 +303,7 @@ Public Class clsRegistration
     Public Function SaveRegistrationInformation(ByVal strApplicationStartyupPath As String) As Boolean
         Try
 
-            SerializeToXml(strApplicationStartyupPath & "\Registration.xml")
+            Return SerializeToXml(strApplicationStartyupPath & "\Registration.xml")
         Catch ex As Exception
             Throw ex
         End Try

@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class Printing
 
-    Private _printDoc As PrintDocument
+    Private WithEvents _printDoc As New PrintDocument
     ''' <summary>
     ''' Top-left corner, in image pixels, of the tile the next page prints.
     ''' </summary>
@@ -69,7 +69,7 @@ Public Class Printing
     ''' The image is disposed after the last page, so printing again needs a fresh Prepare call
     ''' first.
     ''' </summary>
-    Public Sub _printDoc_EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
+    Public Sub _printDoc_EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles _printDoc.EndPrint
         _controlImage.Dispose()
     End Sub
     Public Sub printDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
@@ -201,6 +201,7 @@ Public Class Printing
 
         ' take a pic
         _controlImage = GetImage(tree.Handle, tree.Width, tree.Height)
+        AddHandler _printDoc.PrintPage, AddressOf printDoc_PrintPage
 
         ' reset the tree
         tree.BorderStyle = oldStyle
@@ -268,6 +269,7 @@ Public Class Printing
     Private Sub PreparePanelImage(ByVal pnl As Panel)
         ' take a pic
         _controlImage = GetImage(pnl.Handle, pnl.Width, pnl.Height)
+        AddHandler _printDoc.PrintPage, AddressOf printDoc_PanelPrintPage
 
         Application.DoEvents()
     End Sub

@@ -253,6 +253,7 @@ Public Class Printing
         SendMessage(handle, &H318, hDc, 22)
         ' The HDC must be released before the Graphics or image is used again.
         g.ReleaseHdc(hDc)
+        g.Dispose()
         ReleaseDC(IntPtr.Zero, dcHandle)
 
         Return tmpImg

@@ -15,7 +15,7 @@ fi
 grep -q "smtp.mailhost.example" /etc/hosts || echo "127.0.0.1 smtp.mailhost.example" >> /etc/hosts
 # A default PDF printer (cups-pdf writes to ~/PDF), for the print and preview jobs.
 pgrep -x cupsd >/dev/null || cupsd
-for i in $(seq 30); do lpstat -r >/dev/null 2>&1 && break; sleep 1; done
+for i in $(seq 30); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
 if ! lpstat -d 2>/dev/null | grep -q "destination: PDF"; then
   lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E
   lpadmin -d PDF

@@ -35,9 +35,14 @@ Public Class PrintingTests
                                     End Sub)
         End Function
 
-        ''' <summary>Tiles hold whole rows and each next one starts a pixel below the last.</summary>
+        ''' <summary>Tiles needed along a length: each next tile starts a pixel past the last.</summary>
         Public Function PagesFor(ByVal length As Integer, ByVal tile As Integer) As Integer
             Return CInt(Math.Ceiling((length + 1) / (tile + 1)))
+        End Function
+
+        ''' <summary>Pages down a tree of rows: a tile holds whole rows only.</summary>
+        Public Function PagesDown(ByVal rows As Integer, ByVal rowHeight As Integer) As Integer
+            Return PagesFor(rows * rowHeight, Margins.Height - Margins.Height Mod rowHeight)
         End Function
     End Class
 
@@ -55,20 +60,24 @@ Public Class PrintingTests
         Return form
     End Function
 
+    ''' <summary>Previews the tree with Printing, as a form does, and closes the preview.</summary>
+    Private Shared Function PreviewOf(ByVal tree As TreeView, ByVal title As String) As PageCounter
+        Dim printing As New Printing()
+        Dim counter As New PageCounter(printing)
+        Using counter.ClosesThePreview()
+            printing.PrintPreviewTree(tree, title)
+        End Using
+        Assert.True(counter.PreviewShown)
+        Return counter
+    End Function
+
     <Fact>
     Public Sub PrintPreviewTree_ShowsAsManyPagesAsTheTreeNeeds()
         ' With 16-pixel rows and a 969-pixel high page, 121 rows fill 3 pages of whole rows.
         Using form = TreeForm(121, "Compressors")
             Dim tree = CType(form.Controls(0), TreeView)
-            Dim printing As New Printing()
-            Dim counter As New PageCounter(printing)
-            Using counter.ClosesThePreview()
-                printing.PrintPreviewTree(tree, "Selected compressors")
-            End Using
-            Assert.True(counter.PreviewShown)
-            Dim rowHeight = tree.Nodes(0).Bounds.Height
-            Dim tileHeight = counter.Margins.Height - counter.Margins.Height Mod rowHeight
-            Assert.Equal(counter.PagesFor(121 * rowHeight, tileHeight), counter.Pages)
+            Dim counter = PreviewOf(tree, "Selected compressors")
+            Assert.Equal(counter.PagesDown(121, tree.Nodes(0).Bounds.Height), counter.Pages)
             Assert.True(counter.Pages > 1)
             Assert.True(counter.Ended)
         End Using
@@ -78,17 +87,10 @@ Public Class PrintingTests
     Public Sub PrintPreviewTree_TilesAWideTreeAcrossThenDown()
         Using form = TreeForm(70, "Compressors " & New String("W"c, 60))
             Dim tree = CType(form.Controls(0), TreeView)
-            Dim width = tree.Nodes(0).Bounds.Right
-            Dim printing As New Printing()
-            Dim counter As New PageCounter(printing)
-            Using counter.ClosesThePreview()
-                printing.PrintPreviewTree(tree, "Wide")
-            End Using
-            Dim rowHeight = tree.Nodes(0).Bounds.Height
-            Dim tileHeight = counter.Margins.Height - counter.Margins.Height Mod rowHeight
-            Dim across = counter.PagesFor(width, counter.Margins.Width)
+            Dim counter = PreviewOf(tree, "Wide")
+            Dim across = counter.PagesFor(tree.Nodes(0).Bounds.Right, counter.Margins.Width)
             Assert.Equal(2, across)
-            Assert.Equal(across * counter.PagesFor(70 * rowHeight, tileHeight), counter.Pages)
+            Assert.Equal(across * counter.PagesDown(70, tree.Nodes(0).Bounds.Height), counter.Pages)
         End Using
     End Sub
 

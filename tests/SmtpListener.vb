@@ -60,8 +60,9 @@ Friend Class SmtpListener
                 End Using
             Loop
         Catch ex As SocketException
-            ' Stopped.
+            ' Stopped, while it waited or before it waited again.
         Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
         End Try
     End Sub
 

@@ -195,14 +195,16 @@ Public Class clsMailing
             End If
 
             Dim objSMTPClient As New SmtpClient
-            '' Use explicit credentials for the SMTP server
+            '' Use explicit credentials for the SMTP server: the password is the program's appSettings key SmtpPassword
+            Dim AppReader As New System.Configuration.AppSettingsReader
             objSMTPClient.UseDefaultCredentials = False
-            objSMTPClient.Credentials = New NetworkCredential("mailuser", "SMTP_PASSWORD_PLACEHOLDER")
+            objSMTPClient.Credentials = New NetworkCredential("mailuser", CType(AppReader.GetValue("SmtpPassword", Type.GetType("System.String")), String))
             objSMTPClient.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
             objSMTPClient.Host = "smtp.mailhost.example"
             objSMTPClient.Port = 25
 
             objSMTPClient.Send(objMailMessage)
+            objSMTPClient.Dispose()
             bReturn = True
         Catch ex As Exception
             MsgBox("Unable to Send E-Mail!" & vbCrLf & "Please contact Helpdesk.")
@@ -232,7 +234,7 @@ Public Class clsMailing
         Try
             bReturn = False
             If m_Cc.Length <> 0 Then
-                objMailMessage.Bcc.Add(m_Cc)
+                objMailMessage.CC.Add(m_Cc)
             End If
             objMailMessage.BodyEncoding = Encoding.UTF8
             objMailMessage.Subject = m_Subject
@@ -241,14 +243,16 @@ Public Class clsMailing
             objMailMessage.IsBodyHtml = True
 
             Dim objSMTPClient As New SmtpClient
-            '' Use explicit credentials for the SMTP server
+            '' Use explicit credentials for the SMTP server: the password is the program's appSettings key SmtpPassword
+            Dim AppReader As New System.Configuration.AppSettingsReader
             objSMTPClient.UseDefaultCredentials = False
-            objSMTPClient.Credentials = New NetworkCredential("mailuser", "SMTP_PASSWORD_PLACEHOLDER")
+            objSMTPClient.Credentials = New NetworkCredential("mailuser", CType(AppReader.GetValue("SmtpPassword", Type.GetType("System.String")), String))
             objSMTPClient.DeliveryMethod = Net.Mail.SmtpDeliveryMethod.Network
             objSMTPClient.Host = "smtp.mailhost.example"
             objSMTPClient.Port = 25
 
             objSMTPClient.Send(objMailMessage)
+            objSMTPClient.Dispose()
             bReturn = True
         Catch ex As Exception
             MsgBox("Unable to Send E-Mail!" & vbCrLf & "Please contact Helpdesk.")
@@ -325,11 +329,11 @@ Public Class clsMailing
                 Select Case ConnectionQualityString
                     Case "Good"
                         Online = True
-                        ConnectionQualityString = "Good"
-                    Case "Intermittent"
-                        ConnectionQualityString = "Good"
-                    Case "Off"
                         ConnectionQualityString = "Intermittent"
+                    Case "Intermittent"
+                        ConnectionQualityString = "Off"
+                    Case "Off"
+                        ConnectionQualityString = "Off"
                 End Select
             End If
         Else

@@ -16,6 +16,7 @@ Public Class MailingTests
             Assert.True(NewMail().SendMail(attachment))
             Dim message = Assert.Single(server.Messages)
             Assert.Equal({"sales@example.com", "lead@example.com"}, server.Recipients)
+            Assert.Equal({"mailuser:TestMailPassword"}, server.Logins)
             Assert.Contains("From: selector@example.com", message)
             Assert.Contains("To: sales@example.com", message)
             Assert.Contains("Cc: lead@example.com", message)
@@ -30,12 +31,13 @@ Public Class MailingTests
     End Sub
 
     <Fact>
-    Public Sub SendMailWithOutAttch_SendsTheCopyAsBlindCopy()
+    Public Sub SendMailWithOutAttch_SendsTheMessageWithItsCopy()
         Using server As New SmtpListener()
             Assert.True(NewMail().SendMailWithOutAttch())
             Dim message = Assert.Single(server.Messages)
             Assert.Equal({"sales@example.com", "lead@example.com"}, server.Recipients)
-            Assert.DoesNotContain("lead@example.com", message)
+            Assert.Equal({"mailuser:TestMailPassword"}, server.Logins)
+            Assert.Contains("Cc: lead@example.com", message)
             Assert.Contains("Subject: Rating report", message)
         End Using
     End Sub

@@ -5,12 +5,13 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' A plain SMTP server on 127.0.0.1:25 for the mail tests: it accepts every command and keeps
-''' each message's recipients and raw text.
+''' A plain SMTP server on 127.0.0.1:25 for the mail tests: it offers AUTH LOGIN, accepts every
+''' command and keeps each login ("user:password"), each message's recipients and its raw text.
 ''' </summary>
 Friend Class SmtpListener
     Implements IDisposable
 
+    Public ReadOnly Logins As New List(Of String)
     Public ReadOnly Recipients As New List(Of String)
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly _listener As New TcpListener(IPAddress.Loopback, 25)
@@ -33,6 +34,15 @@ Friend Class SmtpListener
                         Dim line = reader.ReadLine()
                         If line Is Nothing Then Exit Do
                         Select Case line.Split(" "c)(0).ToUpperInvariant()
+                            Case "EHLO"
+                                writer.WriteLine("250-localhost")
+                                writer.WriteLine("250 AUTH LOGIN")
+                            Case "AUTH"
+                                writer.WriteLine("334 VXNlcm5hbWU6")
+                                Dim user = Encoding.UTF8.GetString(Convert.FromBase64String(reader.ReadLine()))
+                                writer.WriteLine("334 UGFzc3dvcmQ6")
+                                Logins.Add(user & ":" & Encoding.UTF8.GetString(Convert.FromBase64String(reader.ReadLine())))
+                                writer.WriteLine("235 OK")
                             Case "RCPT"
                                 SyncLock Recipients
                                     Recipients.Add(line.Substring(line.IndexOf("<") + 1).TrimEnd(">"c))

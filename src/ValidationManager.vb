@@ -332,11 +332,10 @@ Public Class ValidationManager
     End Function
 
     ''' <summary>
-    ''' Inverted result: True means the superheat is below EvaporatorSuperHeat_Min. Like
-    ''' ValidateSubcoolingAll it skips ConstValues and relies on an earlier call to set the
-    ''' limit.
+    ''' Inverted result: True means the superheat is below EvaporatorSuperHeat_Min.
     ''' </summary>
     Public Shared Function ValidateEvaporatorSuperHeat_Min(ByVal EvaporatorSuperHeat As Double) As Boolean
+        ConstValues()
         If EvaporatorSuperHeat < EvaporatorSuperHeat_Min Then
             Return True
         Else
@@ -483,9 +482,8 @@ Public Class ValidationManager
         End If
     End Sub
     ''' <summary>
-    ''' Only the first uCtrlTextBox directly inside objComponent decides the result. Nested
-    ''' containers are walked, but their result is discarded. With no such box at this level the
-    ''' function returns False.
+    ''' Every uCtrlTextBox inside objComponent, nested containers included, must pass CheckInput;
+    ''' the first that fails makes the result False.
     ''' </summary>
     Public Shared Function ValidateText(ByVal objComponent As Object) As Boolean
         Static ctrl As Object
@@ -495,14 +493,13 @@ Public Class ValidationManager
                 If TypeOf ctrl Is uCtrlTextBox Then
                     If ctrl.CheckInput(ctrl) = False Then
                         Return False
-                    Else
-                        Return True
                     End If
 
                 Else
-                    ValidateText(ctrl)
+                    If ValidateText(ctrl) = False Then Return False
                 End If
             Next
+            Return True
         Catch ex As Exception
             Throw ex
 

@@ -104,6 +104,27 @@ Public Class ValidationTests
     End Sub
 
     <Fact>
+    Public Sub ValidateText_ChecksEveryBoxOfTheForm_AndThoseInItsGroups()
+        Using form As New Form(), group As New GroupBox()
+            Dim evaporating As New uCtrlTextBox With {.Required = True, .Text = "20"}
+            Dim condensing As New uCtrlTextBox With {.Required = True, .Tag = "Condensing temperature", .Text = "100"}
+            Dim superheat As New uCtrlTextBox With {.Required = True, .Tag = "Superheat", .Text = "10"}
+            form.Controls.AddRange({evaporating, condensing, group})
+            group.Controls.Add(superheat)
+            Assert.True(ValidationManager.ValidateText(form))
+            For Each box In {condensing, superheat}
+                Dim text = box.Text
+                box.Text = ""
+                Using closer As New DialogCloser()
+                    Assert.False(ValidationManager.ValidateText(form))
+                    Assert.Equal("Invalid Entry|" & box.Tag & vbCrLf & "A value is required here.", Assert.Single(closer.Texts))
+                End Using
+                box.Text = text
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckBlankSpace_RemovesSpacesOfNumbers_AndTrimsLeadingSpacedText()
         Using box As New TextBox With {.Text = " 1 2 "}
             ValidationManager.CheckBlankSpace(box, True)

@@ -207,29 +207,30 @@ Public Class uCtrlTextBox
     Public Sub AttachDecimalSpaces()
         Try
             Dim intDecimalSize As Integer
-            ' With DecimalSpaces 2, "12" becomes "12.00", "12.5" becomes "12.50", "12.345" is cut
-            ' to "12.34" without rounding, and empty text becomes ".00". With 0, "12.7" is cut to
-            ' "12".
+            Dim strDecimalSeparator As String = NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
+            ' With DecimalSpaces 2 and the separator ".", "12" becomes "12.00", "12.5" becomes
+            ' "12.50", "12.345" is cut to "12.34" without rounding, and empty text becomes ".00".
+            ' With 0, "12.7" is cut to "12". A culture's "," works the same way.
             If (_intDecimalSpaces <> 0) Then
 
-                If ((VB.InStr(VB.Trim(Me.Text), ".")) = 0) Then
+                If ((VB.InStr(VB.Trim(Me.Text), strDecimalSeparator)) = 0) Then
 
-                    Me.Text = (Me.Text.PadRight(VB.Len(Me.Text) + 1, Convert.ToChar(".")))
+                    Me.Text = (Me.Text.PadRight(VB.Len(Me.Text) + 1, Convert.ToChar(strDecimalSeparator)))
                     Me.Text = (Me.Text.PadRight(_intDecimalSpaces + VB.Len(Me.Text), Convert.ToChar("0")))
                 Else
                     ' InStr is 1-based and returns 0 when absent. For "12.5" the point is at 3 and
                     ' Len is 4, giving one decimal.
-                    intDecimalSize = VB.Len(Me.Text) - (VB.InStr(VB.Trim(Me.Text), "."))
+                    intDecimalSize = VB.Len(Me.Text) - (VB.InStr(VB.Trim(Me.Text), strDecimalSeparator))
                     ' With more decimals than allowed, the target width is below the length, so
                     ' PadRight leaves the text unchanged and the cut below applies.
                     Me.Text = Me.Text.PadRight(VB.Len(Me.Text) + (_intDecimalSpaces - intDecimalSize), Convert.ToChar("0"))
 
                     If (intDecimalSize > _intDecimalSpaces) Then
-                        Me.Text = VB.Mid(Me.Text, 1, (VB.InStr(VB.Trim(Me.Text), "."))) + VB.Mid(Me.Text, (VB.InStr(VB.Trim(Me.Text), ".") + 1), _intDecimalSpaces)
+                        Me.Text = VB.Mid(Me.Text, 1, (VB.InStr(VB.Trim(Me.Text), strDecimalSeparator))) + VB.Mid(Me.Text, (VB.InStr(VB.Trim(Me.Text), strDecimalSeparator) + 1), _intDecimalSpaces)
                     End If
                 End If
-            ElseIf ((VB.InStr(VB.Trim(Me.Text), ".")) <> 0) Then
-                Me.Text = VB.Mid(Me.Text, 1, (VB.InStr(VB.Trim(Me.Text), ".") - 1))
+            ElseIf ((VB.InStr(VB.Trim(Me.Text), strDecimalSeparator)) <> 0) Then
+                Me.Text = VB.Mid(Me.Text, 1, (VB.InStr(VB.Trim(Me.Text), strDecimalSeparator) - 1))
 
             End If
         Catch ex As System.Exception
@@ -244,6 +245,7 @@ Public Class uCtrlTextBox
     ''' </summary>
     Public Function CheckInput(ByVal sender As uCtrlTextBox) As Boolean
         Try
+            Dim strDecimalSeparator As String = NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
             If (_blnRequiredField) Then
                 If (VB.Trim(sender.Text) = "") Then
 
@@ -258,7 +260,7 @@ Public Class uCtrlTextBox
             End If
             'Check for decimal existance
             If (Not _blnDecimalAllowed) Then
-                If ((VB.InStr(VB.Trim(sender.Text), ".")) <> 0) Then
+                If ((VB.InStr(VB.Trim(sender.Text), strDecimalSeparator)) <> 0) Then
                     Dim strErrorMsg As String
                     strErrorMsg = Me.Tag & vbCrLf & _objResourceNumericUsercontrol.GetString("uctlTextBox.Decimal")
                     MessageBox.Show(strErrorMsg, _objResourceNumericUsercontrol.GetString("uctlTextBox.Caption"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -276,8 +278,9 @@ Public Class uCtrlTextBox
 
             If (Not _blnNegativeAllowed) Then
                 ' Val reads only up to the first character it cannot parse and always treats '.'
-                ' as the decimal point. Val of empty text is 0.
-                If (VB.Val(VB.Trim(sender.Text)) < 0) Then
+                ' as the decimal point, so the culture's separator is turned into '.' first. Val
+                ' of empty text is 0.
+                If (VB.Val(VB.Trim(sender.Text).Replace(strDecimalSeparator, ".")) < 0) Then
                     Dim strErrorMsg As String
                     strErrorMsg = Me.Tag & vbCrLf & _objResourceNumericUsercontrol.GetString("uctlTextBox.Negative")
                     MessageBox.Show(strErrorMsg, _objResourceNumericUsercontrol.GetString("uctlTextBox.Caption"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -288,7 +291,7 @@ Public Class uCtrlTextBox
             End If
             ' Both bounds are inclusive. Empty text that is not required counts as 0, so it passes
             ' whenever 0 lies in the range.
-            If ((VB.Val(Me.Text) > _dblMaxValue) Or (VB.Val(Me.Text) < _dblMinValue)) Then
+            If ((VB.Val(Me.Text.Replace(strDecimalSeparator, ".")) > _dblMaxValue) Or (VB.Val(Me.Text.Replace(strDecimalSeparator, ".")) < _dblMinValue)) Then
                 Dim strErrorMsg As String
                 strErrorMsg = Me.Tag & vbCrLf & _objResourceNumericUsercontrol.GetString("uctlTextBox.ValidRange")
                 MessageBox.Show(strErrorMsg, _objResourceNumericUsercontrol.GetString("uctlTextBox.Caption"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -305,7 +308,7 @@ Public Class uCtrlTextBox
     ' Supress the preview Paste Operation , because its anendless loop. Bug No. 798
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         Try
-            If keyData = Keys.Control Or keyData = Keys.V Then
+            If keyData = (Keys.Control Or Keys.V) Then
                 Return True
             Else
                 Return MyBase.ProcessCmdKey(msg, keyData)

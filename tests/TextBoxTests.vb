@@ -13,6 +13,11 @@ Public Class TextBoxTests
             OnKeyPress(e)
             Return Not e.Handled
         End Function
+
+        ''' <summary>Hands a key with its modifiers to the box as the form's key routing does.</summary>
+        Public Function TakesCommandKey(ByVal keyData As Keys) As Boolean
+            Return ProcessCmdKey(New Message(), keyData)
+        End Function
     End Class
 
     <Fact>
@@ -28,6 +33,9 @@ Public Class TextBoxTests
             Assert.False(box.Accepts("-"c))
             box.Select(0, 0)
             Assert.True(box.Accepts("-"c))
+            ' Paste (Control+V) is swallowed; a plain V goes on to the key filter.
+            Assert.True(box.TakesCommandKey(Keys.Control Or Keys.V))
+            Assert.False(box.TakesCommandKey(Keys.V))
         End Using
     End Sub
 
@@ -78,6 +86,31 @@ Public Class TextBoxTests
             Assert.Equal("Invalid Entry|Superheat" & vbCrLf & "Negative values are not allowed here.", CheckMessage(box, passed))
             Assert.False(passed)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckInput_ReadsTheDecimalCommaOfTheCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim passed As Boolean
+            Using box As New uCtrlTextBox With {.Tag = "Capacity", .MaxValue = 100, .DecimalSpaces = 2, .Text = "12,5"}
+                Assert.Null(CheckMessage(box, passed))
+                Assert.True(passed)
+                Assert.Equal("12,50", box.Text)
+                box.Text = "100,5"
+                Assert.Equal("Invalid Entry|Capacity" & vbCrLf & "The value is outside the allowed range.", CheckMessage(box, passed))
+                Assert.False(passed)
+            End Using
+            Using box As New uCtrlTextBox With {.Tag = "Quantity", .DecimalAllowed = False, .Text = "1,5"}
+                Assert.Equal("Invalid Entry|Quantity" & vbCrLf & "Decimal values are not allowed here.", CheckMessage(box, passed))
+            End Using
+            Using box As New uCtrlTextBox With {.Tag = "Superheat", .NegativeAllowed = False, .DecimalSpaces = 1, .Text = "-0,5"}
+                Assert.Equal("Invalid Entry|Superheat" & vbCrLf & "Negative values are not allowed here.", CheckMessage(box, passed))
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
 End Class

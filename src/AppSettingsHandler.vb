@@ -51,7 +51,7 @@ Public Class AppSettingsHandler
 
     Public Function GetAppSettingsKeyValue(ByVal Key As String) As String
         Dim appnode As XmlNode = GetAppSettings()
-        Dim keyValueNodes As XmlNodeList = appnode.ChildNodes
+        Dim keyValueNodes As XmlNodeList = appnode.SelectNodes("add[@key]")
         For Each keyValueNode As XmlNode In keyValueNodes
             ' The first entry with a matching key wins.
             If keyValueNode.Attributes("key").Value = Key Then
@@ -67,7 +67,7 @@ Public Class AppSettingsHandler
 
     Public Function SetAppSettingsKeyValue(ByVal Key As String, ByVal Val As String) As Boolean
         Dim appnode As XmlNode = GetAppSettings()
-        Dim keyValueNodes As XmlNodeList = appnode.ChildNodes
+        Dim keyValueNodes As XmlNodeList = appnode.SelectNodes("add[@key]")
         ' Only existing keys are changed. Load errors are thrown rather than returned as False.
         For Each keyValueNode As XmlNode In keyValueNodes
             If keyValueNode.Attributes("key").Value = Key Then
@@ -90,9 +90,9 @@ Public Class AppSettingsHandler
         Try
 
             Dim appnode As XmlNode = GetAppSettings()
-            ' The last entry is cloned as a template, so at least one entry with key and value
-            ' attributes must already exist. Duplicate keys are not checked.
-            Dim keyValueNode As XmlNode = appnode.LastChild.CloneNode(True)
+            ' The last add entry with a key is cloned as a template, so at least one entry with
+            ' key and value attributes must already exist. Duplicate keys are not checked.
+            Dim keyValueNode As XmlNode = appnode.SelectSingleNode("add[@key][last()]").CloneNode(True)
             appnode.AppendChild(keyValueNode)
 
             keyValueNode.Attributes("key").Value = Key
@@ -111,7 +111,7 @@ Public Class AppSettingsHandler
     Public Function RemoveAppSettingKey(ByVal Key As String) As Boolean
         Try
             Dim appnode As XmlNode = GetAppSettings()
-            Dim keyValueNodes As XmlNodeList = appnode.ChildNodes
+            Dim keyValueNodes As XmlNodeList = appnode.SelectNodes("add[@key]")
             For Each keyValueNode As XmlNode In keyValueNodes
                 If keyValueNode.Attributes("key").Value = Key Then
                     ' Returning right after the removal stops the loop from going on over the

@@ -161,7 +161,7 @@ Public Class clsPreferencesManager
         Dim fs As FileStream = Nothing
 
         Try
-            fs = File.Open(mAppPath, FileMode.Open)
+            fs = File.OpenRead(mAppPath)
             Preference = DirectCast(mfsr.Deserialize(fs), clsPreferencesManager)
         Catch ex As Exception
 

@@ -47,6 +47,23 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AppSettingsHandler_PassesOverCommentsAndEntriesWithoutKey()
+        Dim file = Path.Combine(Path.GetTempPath(), "settings_" & Guid.NewGuid().ToString("N") & ".config")
+        IO.File.WriteAllText(file, "<?xml version=""1.0"" encoding=""utf-8""?><configuration><appSettings><!-- units --><clear /><add key=""Unit"" value=""SI"" /><!-- end --></appSettings></configuration>")
+        Try
+            Dim handler As New AppSettingsHandler With {.ConfigFilePath = file}
+            Assert.Equal("SI", handler.GetAppSettingsKeyValue("Unit"))
+            Assert.True(handler.SetAppSettingsKeyValue("Unit", "English"))
+            Assert.True(handler.AddAppSettingKey("Language", "German"))
+            Assert.Equal("German", handler.GetAppSettingsKeyValue("Language"))
+            Assert.True(handler.RemoveAppSettingKey("Unit"))
+            Assert.Equal("key 'Unit' not found.", handler.GetAppSettingsKeyValue("Unit"))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VersionManager_LoadsSavesAndLoadsAgain()
         Dim crypt As New Encryption()
         File.WriteAllText(Path.Combine(ProgramFolder, "Version.dat"), crypt.Encrypt("ApplicationVersion=1.0|InstallationDate=1/1/2026|LastUpdateDate=1/1/2026|DatabaseUpdateDate=1/1/2026|UpdateInterval=30|CurrentRun=3|MaxRuns=10") & vbCrLf)
@@ -143,6 +160,10 @@ Public Class SettingsTests
         Assert.Equal(2, loaded.Quantity)
         Assert.True(loaded.AvailbaleReportFormats("PDF"))
         Assert.False(loaded.AvailbaleReportFormats("Excel"))
+        ' A file that may only be read, here one that another program holds open for reading.
+        Using reader = IO.File.Open(file, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Equal("SI", clsPreferencesManager.GetPreferences().Unit)
+        End Using
     End Sub
 
 End Class

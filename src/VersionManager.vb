@@ -258,6 +258,7 @@ Public Class VersionManager
     ''' <remarks></remarks>
     Private Function GetInstallationDate() As DateTime
         Dim reader As StreamReader = New StreamReader(_InstallationDateFilePath)
+        reader.Close()
         Dim File_Info As New FileInfo(_InstallationDateFilePath)
         Dim iDate As DateTime
         ' The date is the file's creation time; the file's content plays no part.
@@ -278,6 +279,7 @@ Public Class VersionManager
         Dim temp As String = String.Empty
         Dim DTDate As New DateTime
         temp = reader.ReadLine()
+        reader.Close()
         ' Appending an empty string turns a Nothing line from an empty file into an empty
         ' string. In that case the result is DateTime.MinValue.
         If (temp & "").Trim <> "" Then

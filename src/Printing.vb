@@ -52,6 +52,10 @@ Public Class Printing
     Private Shared Function CreateCompatibleBitmap(ByVal hDC As IntPtr, ByVal width As Integer, ByVal height As Integer) As IntPtr
     End Function
 
+    <DllImport("gdi32.dll")> _
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
     Public Sub New()
         Try
             ' Changes the culture of the calling thread, not just this object, so all later
@@ -66,11 +70,14 @@ Public Class Printing
     End Sub
 
     ''' <summary>
-    ''' The image is disposed after the last page, so printing again needs a fresh Prepare call
-    ''' first.
+    ''' After the last page the next print starts again at page 1 and the first tile, so the
+    ''' image can be printed again, as from the preview window. The image is disposed when its
+    ''' print or preview is done.
     ''' </summary>
     Public Sub _printDoc_EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles _printDoc.EndPrint
-        _controlImage.Dispose()
+        _pageNumber = 0
+        _lastPrintPosition = Point.Empty
+        _currentDir = PrintDirection.Horizontal
     End Sub
     Public Sub printDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
 
@@ -94,13 +101,13 @@ Public Class Printing
         End If
 
         ' Tiles go left to right across a row, then back to X = 0 and down one tile. Each step
-        ' adds the tile size plus 1, so with 800-wide tiles X goes 0, 801, 1602.
+        ' adds the tile size, so with 800-wide tiles X goes 0, 800, 1600.
         If _currentDir = PrintDirection.Horizontal Then
             If nextPrintPosition.Right < _controlImage.Width - _scrollBarWidth Then
-                _lastPrintPosition.X += (nextPrintPosition.Width + 1)
+                _lastPrintPosition.X += nextPrintPosition.Width
             Else
                 _lastPrintPosition.X = 0
-                _lastPrintPosition.Y += (nextPrintPosition.Height + 1)
+                _lastPrintPosition.Y += nextPrintPosition.Height
                 _currentDir = PrintDirection.Vertical
             End If
         Else
@@ -108,13 +115,13 @@ Public Class Printing
             ' tile.
             If _currentDir = PrintDirection.Vertical And nextPrintPosition.Right < _controlImage.Width - _scrollBarWidth Then
                 _currentDir = PrintDirection.Horizontal
-                _lastPrintPosition.X += (nextPrintPosition.Width + 1)
+                _lastPrintPosition.X += nextPrintPosition.Width
             Else
-                _lastPrintPosition.Y += (nextPrintPosition.Height + 1)
+                _lastPrintPosition.Y += nextPrintPosition.Height
             End If
         End If
 
-        Dim brsh As Brush = New SolidBrush(Color.Black)
+        Dim brsh As Brush
 
         brsh = New SolidBrush(Color.Black)
         Dim pageString As String = _pageNumber.ToString(System.Globalization.NumberFormatInfo.CurrentInfo)
@@ -135,6 +142,7 @@ Public Class Printing
             ' puts the title at 50 minus half its height.
             Dim titleDrawPoint As New PointF(e.MarginBounds.Left, ((e.MarginBounds.Top - e.PageBounds.Top) / 2) - (titleStringSize.Height / 2))
             page.DrawString(_title, f1, brsh, titleDrawPoint)
+            f1.Dispose()
 
         End If
 
@@ -148,6 +156,9 @@ Public Class Printing
         Dim pt3 As New PointF((e.MarginBounds.Right + (e.PageBounds.Right - e.MarginBounds.Right) / 2 + 5), (e.MarginBounds.Bottom + (e.PageBounds.Bottom - e.MarginBounds.Bottom) / 2 + pageStringSize.Height + 5)) '------ Page rectangle bottom right corner
         pn.LineJoin = Drawing2D.LineJoin.Miter
         page.DrawRectangle(pn, pt.X, pt.Y, pt1.X - pt.X, pt2.Y - pt.Y)
+        pn.Dispose()
+        f.Dispose()
+        brsh.Dispose()
 
 
     End Sub
@@ -201,6 +212,9 @@ Public Class Printing
 
         ' take a pic
         _controlImage = GetImage(tree.Handle, tree.Width, tree.Height)
+        ' One page handler at a time, whichever image was prepared before.
+        RemoveHandler _printDoc.PrintPage, AddressOf printDoc_PanelPrintPage
+        RemoveHandler _printDoc.PrintPage, AddressOf printDoc_PrintPage
         AddHandler _printDoc.PrintPage, AddressOf printDoc_PrintPage
 
         ' reset the tree
@@ -222,6 +236,7 @@ Public Class Printing
         previewDialog.Document = _printDoc
 
         previewDialog.ShowDialog()
+        _controlImage.Dispose()
     End Sub
 
     ''' <summary>
@@ -237,6 +252,7 @@ Public Class Printing
         If printDialog.ShowDialog() = DialogResult.OK Then
             _printDoc.Print()
         End If
+        _controlImage.Dispose()
 
     End Sub
 
@@ -248,6 +264,8 @@ Public Class Printing
         Dim dcHandle As IntPtr = GetDC(IntPtr.Zero)
         Dim bmpHandle As IntPtr = CreateCompatibleBitmap(dcHandle, width, height)
         Dim tmpImg As Image = Image.FromHbitmap(bmpHandle)
+        ' FromHbitmap makes a copy, so the bitmap handle is freed at once.
+        DeleteObject(bmpHandle)
         Dim g As Graphics = Graphics.FromImage(tmpImg)
         Dim hDc As IntPtr = g.GetHdc
         SendMessage(handle, &H318, hDc, 22)
@@ -265,11 +283,14 @@ Public Class Printing
         Dim previewDialog As New PrintPreviewDialog
         previewDialog.Document = _printDoc
         previewDialog.ShowDialog()
+        _controlImage.Dispose()
     End Sub
 
     Private Sub PreparePanelImage(ByVal pnl As Panel)
         ' take a pic
         _controlImage = GetImage(pnl.Handle, pnl.Width, pnl.Height)
+        RemoveHandler _printDoc.PrintPage, AddressOf printDoc_PrintPage
+        RemoveHandler _printDoc.PrintPage, AddressOf printDoc_PanelPrintPage
         AddHandler _printDoc.PrintPage, AddressOf printDoc_PanelPrintPage
 
         Application.DoEvents()
@@ -292,7 +313,7 @@ Public Class Printing
 
         page.DrawImage(_controlImage, drawArea, nextPrintPosition, GraphicsUnit.Pixel)
 
-        Dim brsh As Brush = New SolidBrush(Color.Black)
+        Dim brsh As Brush
 
         brsh = New SolidBrush(Color.Black)
         Dim pageString As String = _pageNumber.ToString(System.Globalization.NumberFormatInfo.CurrentInfo)
@@ -309,6 +330,7 @@ Public Class Printing
             Dim titleStringSize As SizeF = page.MeasureString(_title, f1)
             Dim titleDrawPoint As New PointF(e.MarginBounds.Left, ((e.MarginBounds.Top - e.PageBounds.Top) / 2) - (titleStringSize.Height / 2))
             page.DrawString(_title, f1, brsh, titleDrawPoint)
+            f1.Dispose()
 
         End If
 
@@ -320,6 +342,9 @@ Public Class Printing
         Dim pt3 As New PointF((e.MarginBounds.Right + (e.PageBounds.Right - e.MarginBounds.Right) / 2 + 5), (e.MarginBounds.Bottom + (e.PageBounds.Bottom - e.MarginBounds.Bottom) / 2 + pageStringSize.Height + 5)) '------ Page rectangle bottom right corner
         pn.LineJoin = Drawing2D.LineJoin.Miter
         page.DrawRectangle(pn, pt.X, pt.Y, pt1.X - pt.X, pt2.Y - pt.Y)
+        pn.Dispose()
+        f.Dispose()
+        brsh.Dispose()
 
     End Sub
 End Class

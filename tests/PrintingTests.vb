@@ -35,9 +35,9 @@ Public Class PrintingTests
                                     End Sub)
         End Function
 
-        ''' <summary>Tiles needed along a length: each next tile starts a pixel past the last.</summary>
+        ''' <summary>Tiles needed along a length: each next tile starts where the last ended.</summary>
         Public Function PagesFor(ByVal length As Integer, ByVal tile As Integer) As Integer
-            Return CInt(Math.Ceiling((length + 1) / (tile + 1)))
+            Return CInt(Math.Ceiling(length / tile))
         End Function
 
         ''' <summary>Pages down a tree of rows: a tile holds whole rows only.</summary>
@@ -80,6 +80,39 @@ Public Class PrintingTests
             Assert.Equal(counter.PagesDown(121, tree.Nodes(0).Bounds.Height), counter.Pages)
             Assert.True(counter.Pages > 1)
             Assert.True(counter.Ended)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintPreviewTree_PrintsFromThePreview_AndPreviewsAgain()
+        Using form = TreeForm(121, "Compressors")
+            Dim tree = CType(form.Controls(0), TreeView)
+            Dim printing As New Printing()
+            Dim counter As New PageCounter(printing)
+            Dim errors As New List(Of String)
+            ' Windows' preview prints its document from its print button (Mono's button only
+            ' logs); here into a preview controller, so that no printer is needed.
+            Using New DialogCloser(Sub(dialog)
+                                       If TypeOf dialog Is PrintPreviewDialog Then
+                                           Dim document = CType(dialog, PrintPreviewDialog).Document
+                                           document.PrintController = New PreviewPrintController()
+                                           Try
+                                               document.Print()
+                                           Catch ex As Exception
+                                               errors.Add(ex.Message)
+                                           End Try
+                                           dialog.Close()
+                                       End If
+                                   End Sub)
+                printing.PrintPreviewTree(tree, "Selected compressors")
+            End Using
+            Dim pages = counter.PagesDown(121, tree.Nodes(0).Bounds.Height)
+            Assert.Empty(errors)
+            Assert.Equal(2 * pages, counter.Pages)
+            Using counter.ClosesThePreview()
+                printing.PrintPreviewTree(tree, "Selected compressors")
+            End Using
+            Assert.Equal(3 * pages, counter.Pages)
         End Using
     End Sub
 

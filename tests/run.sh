@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 missing=""
-for pkg in mono-complete libmono-sqlite4.0-cil xvfb xauth gcc cups printer-driver-cups-pdf poppler-utils; do
+for pkg in mono-complete libmono-sqlite4.0-cil xvfb xauth x11-utils gcc cups printer-driver-cups-pdf poppler-utils; do
   dpkg -s "$pkg" >/dev/null 2>&1 || missing="$missing $pkg"
 done
 if [ -n "$missing" ]; then
@@ -22,4 +22,7 @@ if ! lpstat -d 2>/dev/null | grep -q "destination: PDF"; then
 fi
 dotnet build tests/Tests.vbproj
 cd tests/bin/Debug/net48
-MONO_IOMAP=all xvfb-run -a mono xunit.console.exe Tests.dll -noappdomain -parallel none "$@"
+# Xvfb's own errors go to the log, and the runner starts once the display answers.
+MONO_IOMAP=all xvfb-run -a -e /dev/stderr sh -c \
+  'for i in $(seq 30); do xdpyinfo >/dev/null 2>&1 && break; sleep 1; done
+   exec mono xunit.console.exe Tests.dll -noappdomain -parallel none "$@"' sh "$@"

@@ -22,17 +22,21 @@ if ! lpstat -d 2>/dev/null | grep -q "destination: PDF"; then
 fi
 dotnet build tests/Tests.vbproj
 cd tests/bin/Debug/net48
-# Xvfb's own errors go to the log, and the runner starts once the display answers; a display
-# that never answers gets a fresh Xvfb, up to three times.
+# The runner starts once the display answers; a display that never answers gets a fresh Xvfb, up
+# to three times, and Xvfb's own errors are printed.
 nodisplay=$(mktemp -u)
+xvfblog=$(mktemp)
+trap 'rm -f "$xvfblog"' EXIT
 for try in 1 2 3; do
   status=0
-  NODISPLAY=$nodisplay MONO_IOMAP=all xvfb-run -a -e /dev/stderr sh -c \
+  NODISPLAY=$nodisplay MONO_IOMAP=all xvfb-run -a -e "$xvfblog" sh -c \
     'for i in $(seq 20); do xdpyinfo >/dev/null 2>&1 && break; sleep 1; done
      xdpyinfo >/dev/null 2>&1 || { echo "no X display at $DISPLAY" >&2; touch "$NODISPLAY"; exit 1; }
      exec mono xunit.console.exe Tests.dll -noappdomain -parallel none "$@"' sh "$@" || status=$?
   [ -e "$nodisplay" ] || exit "$status"
+  cat "$xvfblog" >&2
   rm -f "$nodisplay"
+  : > "$xvfblog"
   sleep 5
 done
 exit 1

@@ -279,17 +279,17 @@ Public Class clsCommonUtility
 
 
     ''' <summary>
-    ''' Although named with an int prefix, this field is a Double, and the property reads and
-    ''' writes it unchanged. The default of 10 has no unit switch, unlike SetDefaultCondSubool.
+    ''' The property reads and writes this Double unchanged. The default of 10 has no unit
+    ''' switch, unlike SetDefaultCondSubool.
     ''' </summary>
-    Private Shared _intEcoSubcool As Double = 10
+    Private Shared _dblEcoSubcool As Double = 10
     Public Shared Property EcoSubcool() As Double
         Get
-            Return _intEcoSubcool
+            Return _dblEcoSubcool
 
         End Get
         Set(ByVal value As Double)
-            _intEcoSubcool = value
+            _dblEcoSubcool = value
         End Set
     End Property
 
@@ -297,28 +297,28 @@ Public Class clsCommonUtility
     ''' This is a Double with a fixed default of 10. It stays at 10 until EcoSuperheat is
     ''' assigned.
     ''' </summary>
-    Private Shared _intEcoSuperheat As Double = 10
+    Private Shared _dblEcoSuperheat As Double = 10
     Public Shared Property EcoSuperheat() As Double
         Get
-            Return _intEcoSuperheat
+            Return _dblEcoSuperheat
 
         End Get
         Set(ByVal value As Double)
-            _intEcoSuperheat = value
+            _dblEcoSuperheat = value
         End Set
     End Property
 
     ''' <summary>
     ''' This is a Double with a fixed default of 10. It stays at 10 until EcoDelta is assigned.
     ''' </summary>
-    Private Shared _intEcoDelta As Double = 10
+    Private Shared _dblEcoDelta As Double = 10
     Public Shared Property EcoDelta() As Double
         Get
-            Return _intEcoDelta
+            Return _dblEcoDelta
 
         End Get
         Set(ByVal value As Double)
-            _intEcoDelta = value
+            _dblEcoDelta = value
         End Set
     End Property
     Private Shared blnDispCompInGrid_OnProjLoad As Boolean = False
@@ -340,12 +340,12 @@ Public Class clsCommonUtility
     Public Shared blnISMechanicalTab As Boolean
     Private Shared intTotalAnnualHours As Integer
     ''' <summary>
-    ''' Despite the dbl prefix, this field and the next two are declared As String, and their
-    ''' properties take and return text. Convert the value before using it in arithmetic.
+    ''' This field and the next two hold text, and their properties take and return it. Convert
+    ''' the value before using it in arithmetic.
     ''' </summary>
-    Private Shared dblAutomaticSubcooling As String
-    Private Shared dblTotalAutomaticSubcooling As String
-    Private Shared dblTotalEvaporatorCapacity As String
+    Private Shared strAutomaticSubcooling As String
+    Private Shared strTotalAutomaticSubcooling As String
+    Private Shared strTotalEvaporatorCapacity As String
     Private Shared dblMechSucoolingPowerForSystemReport As Double
     Private Shared dblMechSucoolingCompCapacityForSystemReport As Double
     'Variables which are used to decide when to Show Message
@@ -1621,28 +1621,28 @@ Public Class clsCommonUtility
 
     Public Shared Property AutomaticSubcooling() As String
         Get
-            Return dblAutomaticSubcooling
+            Return strAutomaticSubcooling
         End Get
         Set(ByVal value As String)
-            dblAutomaticSubcooling = value
+            strAutomaticSubcooling = value
         End Set
     End Property
 
     Public Shared Property TotalAutomaticSubcooling() As String
         Get
-            Return dblTotalAutomaticSubcooling
+            Return strTotalAutomaticSubcooling
         End Get
         Set(ByVal value As String)
-            dblTotalAutomaticSubcooling = value
+            strTotalAutomaticSubcooling = value
         End Set
     End Property
 
     Public Shared Property TotalEvaporatorCapacity() As String
         Get
-            Return dblTotalEvaporatorCapacity
+            Return strTotalEvaporatorCapacity
         End Get
         Set(ByVal value As String)
-            dblTotalEvaporatorCapacity = value
+            strTotalEvaporatorCapacity = value
         End Set
     End Property
 

@@ -63,13 +63,8 @@ Public Class clsCommonUtility
 
     Private Shared _SubcoolWOMechSC As Double
 
-    ''' <summary>
-    ''' The cities connection string is stored in the field with two leading underscores, and
-    ''' ConnectionStringCities reads and writes that exact name. Keep the two in step if either
-    ''' is renamed.
-    ''' </summary>
     Private Shared _strConectionStringCPSEC, _strConnectionStringRatings, _strConnectionStringEnvelopes, _
-   __strConectionStringCities, _strConnectionStringWeather, _strConnectionStringWinterHeatingHours, _
+   _strConectionStringCities, _strConnectionStringWeather, _strConnectionStringWinterHeatingHours, _
    _strConnectionStringMechanicalSpecs, _strConnectionStringBOM As String
 
     Private _intTotalRuns As Integer
@@ -362,7 +357,7 @@ Public Class clsCommonUtility
 
     Private Shared strModApplicationArray As String()
 
-    Private Shared strNonValrerixModelsrray As String()
+    Private Shared strNonValrerixModelsArray As String()
 
     Private Shared strModApprovedVoltageArray As String()
 
@@ -1297,10 +1292,10 @@ Public Class clsCommonUtility
 
     Public Shared Property ConnectionStringCities() As String
         Get
-            Return __strConectionStringCities
+            Return _strConectionStringCities
         End Get
         Set(ByVal value As String)
-            __strConectionStringCities = value
+            _strConectionStringCities = value
         End Set
     End Property
 
@@ -1747,10 +1742,10 @@ Public Class clsCommonUtility
 
     Public Shared Property NonValrerixModels() As String()
         Get
-            Return strNonValrerixModelsrray
+            Return strNonValrerixModelsArray
         End Get
         Set(ByVal value As String())
-            strNonValrerixModelsrray = value
+            strNonValrerixModelsArray = value
         End Set
     End Property
 

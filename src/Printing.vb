@@ -63,8 +63,6 @@ Public Class Printing
             ' culture stays unchanged.
             Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
         Catch ex As Exception
-            Dim strException As String = ""
-
         End Try
 
     End Sub

@@ -128,7 +128,6 @@ Public Class ValidationManager
     End Sub
 
     Public Shared Function ValidateReturnGasTemp(ByVal ReturnGasTemp As Double, ByVal EvapTemp As Double) As Boolean
-        Dim dblData As Double = 0.0
         ConstValues()
 
         ReturnValue = ReturnGasTemp_Max
@@ -296,22 +295,16 @@ Public Class ValidationManager
     ''' passes. In SI the limit is rounded to one decimal as in ValidateCompressorSuperHeat_Max.
     ''' </summary>
     Public Shared Function ValidateEvaporatorSuperHeat(ByVal EvaporatorSuperHeat As Double, ByVal EvapTemp As Double, Optional dblCompSuperheat As Double = 0.0) As Boolean
-        Dim dblData As Double = 0.0
-        Dim dblID As Double = 0.0
-        Dim dblOD As Double = 0.0
         ConstValues()
-        dblID = EvapTemp + EvaporatorSuperHeat
-        dblOD = dblID
-        dblData = dblCompSuperheat
 
         If clsCommonUtility.Unit = EnumUnit.SI Then
-            If EvaporatorSuperHeat <= Format(dblData, "0.0") Then
+            If EvaporatorSuperHeat <= Format(dblCompSuperheat, "0.0") Then
                 Return True
             Else
                 Return False
             End If
         Else
-            If EvaporatorSuperHeat <= dblData Then
+            If EvaporatorSuperHeat <= dblCompSuperheat Then
                 Return True
             Else
                 Return False
@@ -603,7 +596,6 @@ Public Class ValidationManager
 
     ' Validate Change setting retunr temp. 
     Public Shared Function ValidateReturnGasTemp_Changesettings(ByVal ReturnGasTemp As Double, ByVal EvapTemp As Double) As Boolean
-        Dim dblData As Double = 0.0
         ConstValues()
 
         ReturnValue = ReturnGasTemp_Max

@@ -33,7 +33,6 @@ Public Class clsCommonUtility
             'Set current culture info as 'en-US' to roll back the regional settings from Windows
             System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
         Catch ex As Exception
-            Dim str As String = ""
         End Try
     End Sub
 
@@ -2675,7 +2674,7 @@ Public Class clsCommonUtility
     Public Shared Sub CheckNumeric(ByVal e As KeyPressEventArgs, ByRef sender As Object, Optional ByVal AllowNegativeValues As Boolean = True)
         'Create the local variables
         Dim textnums As String
-        Dim Textbox1 As TextBox
+        Dim senderTextBox As TextBox
         ' Backspace has code 8 and is the only key that skips every check. Other control
         ' characters that reach KeyPress, such as Enter or Tab, fail the digit check below and
         ' are suppressed.
@@ -2687,7 +2686,7 @@ Public Class clsCommonUtility
             textnums = "0123456789,-."
             ' A sender that is not a TextBox raises InvalidCastException here. It is not
             ' caught, so it reaches the event handler that called this.
-            Textbox1 = sender
+            senderTextBox = sender
             ' IndexOf returns -1 when the key is not in the allowed list.
             If textnums.IndexOf(e.KeyChar) = -1 Then
                 'Check that the character pressed is a valid number. 
@@ -2697,7 +2696,7 @@ Public Class clsCommonUtility
             ' replaces everything. An existing "-" is then no reason to refuse a new one. Only
             ' how many minus signs there are is limited, not where they go, so "12-" can be
             ' typed.
-            If Textbox1.SelectedText <> Textbox1.Text Then
+            If senderTextBox.SelectedText <> senderTextBox.Text Then
 
                 'Check the keypress is not a negative sign
                 If e.KeyChar = "-" And sender.text.contains("-") = True Then
@@ -2743,8 +2742,6 @@ Public Class clsCommonUtility
         ' Tidies the text of a control after editing. The sender is late bound, so it only
         ' needs a text member. Inside this method the IsNumeric parameter hides the VB
         ' IsNumeric function of the same name.
-        Dim sText As String
-        Dim sDouble As String
         Try
             ' The result is True on every path. Text that CDbl cannot read, such as "1-2",
             ' throws inside the Try. The empty catch then leaves the text exactly as typed, so
@@ -2765,11 +2762,9 @@ Public Class clsCommonUtility
                     ' constructor sets to en-US. Under that culture "1,234" reads as 1234.
                     sender.text = CDbl(sender.text)
                 ElseIf IsNumeric And sender.text <> "" And sender.text <> "-" And FormatString <> "" Then
-                    sDouble = sender.text
-                    sText = sDouble
                     ' With a format string the number is re-rendered. For example, "3.14159"
                     ' with "0.00" becomes "3.14".
-                    sender.text = Format(CDbl(sText), FormatString)
+                    sender.text = Format(CDbl(sender.text), FormatString)
                 ElseIf sender.text <> "-" And sender.text <> "" Then
                 Else
                     ' This branch is reached when the text is a lone "-" in either mode, or is

@@ -16,7 +16,6 @@ Public Class clsRounding
 		Catch ex As Exception
 			' If the culture cannot be created, the exception is swallowed and the thread
 			' keeps its existing culture.
-			Dim s As String = ""
 		End Try
 
 	End Sub

@@ -2678,7 +2678,7 @@ Public Class clsCommonUtility
         ' Backspace has code 8 and is the only key that skips every check. Other control
         ' characters that reach KeyPress, such as Enter or Tab, fail the digit check below and
         ' are suppressed.
-        If Asc(e.KeyChar) = CType(Keys.Back, Short) Then    ' Allow the BACKSPACE key.
+        If Asc(e.KeyChar) = Keys.Back Then    ' Allow the BACKSPACE key.
 
         Else
             ' Digits, the comma, the minus and the dot are the only characters let through.
